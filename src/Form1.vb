@@ -41,7 +41,7 @@ Public Class Form1
 
         ' Setting Sorted after filling also sorts the items already added.
         ComboBox1.Sorted = True
-        PictureBox1.ImageLocation = "C:\Documents and Settings\Jorge\Escritorio\JORGE\PYTS2001\DNI TRABAJADORES\PageNotFoundMan.jpg"
+        PictureBox1.ImageLocation = My.Settings.RutaFotos + "PageNotFoundMan.jpg"
         Conexion.Close()
 
     End Sub
@@ -90,37 +90,37 @@ Public Class Form1
         ' including accents and trailing punctuation. Anything else gets the default image.
         Select Case ComboBox1.SelectedItem
             Case "Ortega Navas, Luis"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\luis.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "luis.jpg"
             Case "Prieto Soler, Hugo"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\hugo.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "hugo.jpg"
             Case "Benítez Lara, Tomás"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\tomasbenitez.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "tomasbenitez.jpg"
             Case "Castro Vidal, Pedro"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\pedrocastro.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "pedrocastro.jpg"
             Case "Herrera Campos, Raúl"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\raulherrera.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "raulherrera.jpg"
             Case "Iglesias Mora, Juan Carlos"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\iglesiasmora.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "iglesiasmora.jpg"
             Case "Delgado Rubio, Sergio"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\sergiodelgado.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "sergiodelgado.jpg"
             Case "Vega Cruz, Alberto Julián."
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\albertovega.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "albertovega.jpg"
             Case "Moreno Pastor, Diego"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\diegomoreno.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "diegomoreno.jpg"
             Case "Núñez Gil, Óscar"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\oscarnunez.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "oscarnunez.jpg"
             Case "Cabrera Ruiz, Pablo"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\pablocabrera.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "pablocabrera.jpg"
             Case "Medina Flores, Iván"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\ivanmedina.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "ivanmedina.jpg"
             Case "Medina Flores, Lucía"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\luciamedina.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "luciamedina.jpg"
             Case "Romero Serrano, Andrés"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\andresromero.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "andresromero.jpg"
             Case "Fuentes León, Gonzalo"
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\gonzalofuentes.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "gonzalofuentes.jpg"
             Case Else
-                PictureBox1.ImageLocation = "\\172.26.0.120\i\ELENA\DNI TRABAJADORES\PageNotFoundMan.jpg"
+                PictureBox1.ImageLocation = My.Settings.RutaFotos + "PageNotFoundMan.jpg"
 
         End Select
 

@@ -1,0 +1,4 @@
+CREATE TABLE TRABAJADOR (
+    TRABAJADOR TEXT,
+    [clave personal] TEXT
+);
