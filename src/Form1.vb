@@ -77,6 +77,7 @@ Public Class Form1
                 ' main form closes.
                 Me.Visible = False
             End If
+            Conexion.Close()
         Else
             MsgBox("la contraseña no puede ser vacía", MsgBoxStyle.Exclamation, Nothing)
 

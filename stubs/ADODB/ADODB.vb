@@ -53,6 +53,7 @@ Namespace ADODB
             Using lector As SqliteDataReader = comando.ExecuteReader()
                 Tabla.Load(lector)
             End Using
+            comando.Dispose()
         End Sub
 
         Public ReadOnly Property EOF() As Boolean
