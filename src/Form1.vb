@@ -27,8 +27,7 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim Conexion As New ADODB.Connection
-        Dim Rs As New  _
-        ADODB.Recordset
+        Dim Rs As ADODB.Recordset
 
         Me.ComboBox1.Text = "Nombre de usuario"
         Conexion.ConnectionString = cadena_conexion
@@ -47,7 +46,7 @@ Public Class Form1
     End Sub
     Private Function controlarUsuarioYPass(ByVal usuario As String, ByVal pass As String) As Boolean
         Dim Conexion As New ADODB.Connection
-        Dim Rs As New ADODB.Recordset
+        Dim Rs As ADODB.Recordset
         ' An empty password is rejected before any connection is opened.
         If pass <> "" Then
 

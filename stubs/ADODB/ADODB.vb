@@ -46,9 +46,6 @@ Namespace ADODB
         Private ReadOnly Tabla As New DataTable
         Private Posicion As Integer
 
-        Public Sub New()
-        End Sub
-
         Friend Sub New(ByVal comando As SqliteCommand)
             Using lector As SqliteDataReader = comando.ExecuteReader()
                 Tabla.Load(lector)
