@@ -20,7 +20,7 @@ Public Class Form1
         ' A Nothing string compares equal to "" here, so no selection leaves nombreUsuario
         ' unchanged. The name is stored whether or not the check succeeded.
         If usuario <> "" Then
-            Me.nombreUsuario = usuario.Clone
+            Me.nombreUsuario = usuario
         End If
     End Sub
 
